@@ -88,8 +88,10 @@ Module basNetShare
 
     ''' <summary>
     ''' resume_handle is passed by value as a null pointer, so every call starts at the first entry.
+    ''' basepath and username may be Nothing, so they are marshalled as plain string pointers: a
+    ''' Declare's default for a String (VBByRefStr) fails on Nothing under Mono.
     ''' </summary>
-    Public Declare Unicode Function NetFileEnum Lib "netapi32.dll" (ByVal servername As String, ByVal basepath As String, ByVal username As String, ByVal level As Integer, ByRef bufptr As IntPtr, ByVal prefmaxlen As Integer, ByRef entriesread As Integer, ByRef totalentries As Integer, ByVal resume_handle As IntPtr) As Integer
+    Public Declare Unicode Function NetFileEnum Lib "netapi32.dll" (ByVal servername As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal basepath As String, <MarshalAs(UnmanagedType.LPWStr)> ByVal username As String, ByVal level As Integer, ByRef bufptr As IntPtr, ByVal prefmaxlen As Integer, ByRef entriesread As Integer, ByRef totalentries As Integer, ByVal resume_handle As IntPtr) As Integer
 
 
     ' ドメイン使用可能リソース列挙用
@@ -316,11 +318,12 @@ Module basNetShare
                     ' Each entry is read and the pointer advanced before the admin filter, so a
                     ' skipped share still moves on to the next entry. In a 32-bit process one
                     ' entry is four pointers and four Int32, 32 bytes, so entry 3 starts at bufptr
-                    ' + 96.
+                    ' + 96; in a 64-bit process, with Pack 4, it is 48 bytes. The address is
+                    ' added as 64 bits, since a 64-bit buffer may lie above 2 GB.
                     ssi = CType(Marshal.PtrToStructure(bufptr, GetType(SHARE_INFO_2)), SHARE_INFO_2)
 
                     'increment the pointer
-                    bufptr = CType(bufptr.ToInt32() + Marshal.SizeOf(ssi), IntPtr)
+                    bufptr = CType(bufptr.ToInt64() + Marshal.SizeOf(ssi), IntPtr)
 
                     ' STYPE_SPECIAL is the high bit. An admin disk share has type &H80000000 and
                     ' IPC$ has &H80000003, and both count as special.
@@ -382,11 +385,11 @@ Module basNetShare
             For i = 0 To entriesread - 1
                 Try
                     Dim NFI As New NetFileInfo
-                    ' Steps through the buffer the same way as GetShareInfo. Each FILE_INFO_3 is
-                    ' 20 bytes in a 32-bit process.
+                    ' Steps through the buffer the same way as GetShareInfo, with a 64-bit
+                    ' address. Each FILE_INFO_3 is 20 bytes in a 32-bit process.
                     fi3 = CType(Marshal.PtrToStructure(offset, GetType(FILE_INFO_3)), FILE_INFO_3)
                     'increment the pointer
-                    offset = CType(offset.ToInt32() + Marshal.SizeOf(fi3), IntPtr)
+                    offset = CType(offset.ToInt64() + Marshal.SizeOf(fi3), IntPtr)
                     With NFI
                         'Permissions
                         If fi3.Permissions And &H1 Then .Permissions &= "+Read"
