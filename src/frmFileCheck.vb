@@ -1294,12 +1294,12 @@ Public Class frmFileCheck
             ElseIf Me.rdoAll.Checked = True Then
                 strMsg2 = "全件 : "
                 Me.lblMsgFileHead.Text = mMSG_FILE_HEADER_ALL
-                ' In 全件 mode with ChkPutExclusion checked, "_ALL" is added to the lowercased share
+                ' In 全件 mode with ChkPutExclusion checked, "_all" is added to the lowercased share
                 ' name before the exclusion lookup. Share "Docs" is then looked up as "docs_all",
                 ' so a plain entry "docs" no longer excludes it. Only entries ending in "_all"
                 ' still do, in any case, because the list is lowercased.
                 If Me.ChkPutExclusion.Checked = True Then
-                    strAllListSuffix = "_ALL"
+                    strAllListSuffix = "_all"
                 Else
                     strAllListSuffix = ""
                 End If
