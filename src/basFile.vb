@@ -186,9 +186,11 @@ Module basFile
     End Function
 
     ''' <summary>
-    ''' Opens the folder or file in Explorer.
+    ''' Opens the folder or file in Explorer. Off Windows, Mono reads the arguments as a Unix shell
+    ''' does, where "\\" in quotes is one backslash, so each backslash is doubled there.
     ''' </summary>
     Public Function pOpenExploer(ByVal strPath As String) As eRetCode
+        If Environment.OSVersion.Platform = PlatformID.Unix Then strPath = strPath.Replace("\", "\\")
         Try
             Process.Start("explorer.exe", """" & strPath & """")
         Catch ex As Exception

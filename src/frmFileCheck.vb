@@ -556,7 +556,7 @@ Public Class frmFileCheck
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
-    ''' <remarks>未使用</remarks>
+    ''' <remarks>\\srv\docs\a\b.txt は \\srv\(移動先)\docs\a\b.txt へ移動する</remarks>
     Private Sub ObjMenuFileMove_Click(
             sender As System.Object,
             e As System.EventArgs) Handles objMenuFileMove.Click
@@ -575,6 +575,35 @@ Public Class frmFileCheck
             Exit Sub
         End If
 
+        Try
+            ' 移動元・移動先
+            Dim strFile As String = Me.lstFile.Text.Split(vbTab)(1).Trim
+            Dim intServerEnd As Integer = strFile.IndexOf("\", 2)
+            Dim strShareMove As String = strFile.Substring(0, intServerEnd) & "\" & Me.txtShareMove.Text
+            Dim strFileMove As String = strShareMove & strFile.Substring(intServerEnd)
+
+            ' サーバー接続
+            pRetVal = basNetShare.pConnectServer(Me.txtUser.Text, Me.txtPassword.Text, strShareMove, strMsg)
+            If pRetVal = basComm.eRetCode.failed Then
+                Call MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            Call basFile.pCreateFolder(basFile.pGetFilePathName2PathNameNet(strFileMove))
+            System.IO.File.Move(strFile, strFileMove)
+
+            ' 選択行を外す間は選択イベントを止める
+            mbolEvents = True
+            Me.lstFile.Items.RemoveAt(Me.lstFile.SelectedIndex)
+            mbolEvents = False
+            Me.txtNumFile.Text = Me.lstFile.Items.Count.ToString("#,##0")
+            strMsg = " 移動:" & strFile & " -> " & strFileMove
+            Call basCommForm.pAddListBoxItem(strMsg, Me.LstLog, False, False, True, False, False, False, True)
+        Catch ex As Exception
+            strMsg = "ObjMenuFileMove.でエラーがありました."
+            strMsg = strMsg & vbCrLf & " " & ex.Message
+            strMsg = strMsg & vbCrLf & "のエラーがありました."
+            Call MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
     End Sub
 
     ''' <summary>
