@@ -61,6 +61,14 @@ Public Class SettingsTests
             Assert.Equal("srvb", objForm.txtServerCurr.Text)
             objForm.cmdDel.PerformClick()
             Assert.Equal({"srva"}, objForm.lstServer.Items.Cast(Of String))
+
+            Dim objTitles As New Dictionary(Of Label, TextBox) From {{objForm.lblTitleServerName, objForm.txtServerCurr},
+                {objForm.lblTitleUser, objForm.txtUser}, {objForm.lblTitleExtend, objForm.txtExtend}, {objForm.lblTitlePass, objForm.txtPassword}}
+            For Each objTitle In objTitles
+                objTitle.Value.Text = "x"
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(objTitle.Key, {EventArgs.Empty})
+                Assert.Equal("", objTitle.Value.Text)
+            Next
         Finally
             objForm.lstServer.Items.Clear()
             objForm.Close()
