@@ -11,7 +11,8 @@ Public Class NetworkTests
 
     Private Shared Sub Clean()
         Desk.Remove("/localhost/t3docs", "/localhost/t3adm$", "/localhost/t5docs", "/localhost/t6docs", "/localhost/T6Skip",
-                    "/localhost/_DeleteFiles", "/" & Host)
+                    "/localhost/_DeleteFiles", "/" & Host & "/t6more")
+        If IO.Directory.Exists("/" & Host) AndAlso Not IO.Directory.EnumerateFileSystemEntries("/" & Host).Any Then IO.Directory.Delete("/" & Host)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
