@@ -179,10 +179,12 @@ Module basFile
     End Function
 
     ''' <summary>
-    ''' フォルダ名(ローカル)
+    ''' フォルダ名. Its caller, pConnectServer, hands it a share ("\\srv\docs") and needs the server
+    ''' ("\\srv"), which Path.GetDirectoryName does not give for a UNC root, so it splits as the Net
+    ''' version does.
     ''' </summary>
     Public Function pGetFilePathName2PathName(ByVal strFile As String) As String
-        Return System.IO.Path.GetDirectoryName(strFile)
+        Return pGetFilePathName2PathNameNet(strFile)
     End Function
 
     ''' <summary>
