@@ -422,7 +422,8 @@ Module basNetShare
 
     ''' <summary>
     ''' Returns True only when an echo reply with status Success arrives within 400 ms. A
-    ''' PingException or any other status writes a coloured warning to the console, plays the
+    ''' PingException, the SocketException that Mono throws itself for a host name it cannot
+    ''' resolve, or any other status writes a coloured warning to the console, plays the
     ''' exclamation sound and returns False.
     ''' </summary>
     Public Function PingServer(ByVal Servername As String) As Boolean
@@ -439,7 +440,7 @@ Module basNetShare
         PingBuffer = System.Text.ASCIIEncoding.ASCII.GetBytes("NetShareEnum Says Hello")
         Try
             pingreply = objPing.Send(Servername, 400, PingBuffer, PingOptions)
-        Catch objException As Net.NetworkInformation.PingException
+        Catch objException As Exception When TypeOf objException Is Net.NetworkInformation.PingException OrElse TypeOf objException Is Net.Sockets.SocketException
             Console.ForegroundColor = ConsoleColor.Yellow
             Console.BackgroundColor = ConsoleColor.Red
             My.Computer.Audio.PlaySystemSound(System.Media.SystemSounds.Exclamation)

@@ -37,6 +37,13 @@ Public Class NetworkTests
         Assert.Empty(objForm.lstShare.Items)
         Assert.Contains(" ERROR:" & Host & " 取得できませんでした.", objForm.LstLog.Items.Cast(Of String))
 
+        objForm.txtServer.Text = "nosuchhost.invalid"
+        objForm.cmdAdd.PerformClick()
+        Desk.SelectItem(objForm.lstServer, "nosuchhost.invalid")
+        objForm.cmdGet.PerformClick()
+        Assert.True(objForm.Visible)
+        Assert.Contains(" ERROR:nosuchhost.invalid 取得できませんでした.", objForm.LstLog.Items.Cast(Of String))
+
         objForm.txtPassword.Text = ""
         objForm.cmdGet.PerformClick()
         Assert.Equal("パスワードが未設定", objForm.lblMessageStatus.Text)
