@@ -1148,9 +1148,8 @@ Public Class frmFileCheck
         Dim intN As Integer = -1
         Dim strMsg As String = ""
 
-        ' mShare and lstShare are reset before the lookup. After a failed lookup, mShare is a
-        ' single empty slot and lstShare is empty.
-        ReDim mShare(0)
+        ' mShare and lstShare are reset before the lookup. After a failed lookup, both are empty.
+        ReDim mShare(-1)
         Me.lstShare.Items.Clear()
         txtNumShare.Text = ""
 

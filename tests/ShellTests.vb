@@ -69,9 +69,17 @@ Public Class ShellTests
         objForm.objMenuFileOpenShare.PerformClick()
         Assert.Equal("explorer.exe \\localhost\t9docs", Reports(2)(1))
 
+        ' After a server that lists no shares, the file's own folder is opened.
+        objForm.txtServer.Text = Environment.MachineName
+        objForm.cmdAdd.PerformClick()
+        Desk.SelectItem(objForm.lstServer, Environment.MachineName)
+        objForm.cmdGet.PerformClick()
+        objForm.objMenuFileOpenShare.PerformClick()
+        Assert.Equal("explorer.exe \\localhost\t9docs\sub", Reports(3)(2))
+
         objForm.ChkPutLog.Checked = True
         objForm.cmdOpenLog.PerformClick()
-        Assert.Equal("explorer.exe " & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\log", Reports(3)(2))
+        Assert.Equal("explorer.exe " & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\log", Reports(4)(3))
         Assert.True(IO.Directory.Exists(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log")))
     End Sub
 
