@@ -1952,7 +1952,7 @@ Public Class frmFileCheck
                     strServer = ""
                     objProgressBar.Value = intCount
                     For intServer = 0 To strShareArray.Count - 1
-                        If strSplit(1).IndexOf(strShareArray(intServer)) = 0 Then
+                        If strSplit(1).IndexOf(strShareArray(intServer) & "\") = 0 Then
                             strServer = strShareArray(intServer).Replace("\\", "")
                             ' For "\\srv\docs\a\b.txt", the prefix "\\srv\" is removed, leaving
                             ' "docs\a\b.txt", and the share column gets "docs". strFolder is
@@ -1995,7 +1995,7 @@ Public Class frmFileCheck
                     ' 指定拡張子チェック
                     bolFound = False
                     For intColCount = 0 To strExclude.Length - 1
-                        If strExtend = strExclude(intColCount) Then
+                        If strExtend.ToLower = strExclude(intColCount) Then
                             bolFound = True
                             Exit For
                         End If

@@ -17,8 +17,12 @@ Public Class ExcelTests
     Public Sub Job7_ExportWritesTheListAndOffersToOpenIt()
         Desk.MakeFile("/localhost/t7docs/a.txt", 40, 3 * 1024 * 1024)
         Desk.MakeFile("/localhost/t7docs/b.log")
+        Desk.MakeFile("/localhost/t7docs/c.TXT")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
         Desk.ListFiles(objForm, "t7docs")
+        ' A listed server whose name begins the files' server name.
+        objForm.txtServer.Text = "local"
+        objForm.cmdAdd.PerformClick()
         Dim strFile As String = IO.Path.Combine(Desk.DeskTop, "ShareFiles.xlsx")
         IO.File.Delete(strFile)
 
@@ -37,6 +41,7 @@ Public Class ExcelTests
             Dim objNew As IXLRow = objSheet.RowsUsed().First(Function(r) r.Cell(3).GetText() = "\\localhost\t7docs\b.log")
             Assert.Equal({"log", "-", ""}, {4, 5, 7}.Select(Function(c) objNew.Cell(c).GetText()))
             Assert.Equal(XLColor.FromArgb(178, 178, 178), objNew.Cell(4).Style.Fill.BackgroundColor)
+            Assert.Equal("○", objSheet.RowsUsed().First(Function(r) r.Cell(3).GetText() = "\\localhost\t7docs\c.TXT").Cell(5).GetText())
             Assert.Equal(1, objSheet.SheetView.SplitRow)
         End Using
     End Sub
