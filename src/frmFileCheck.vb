@@ -14,7 +14,7 @@ Public Class frmFileCheck
     Private mbolEvents As Boolean = False                       ' イベント制御
     ''' <summary>
     ''' Set by cmdStop, read between shares and between servers in GetFileExclusion, and cleared at
-    ''' the end of that method.
+    ''' the end of that method and again when the full scan's export has ended.
     ''' </summary>
     Private mbolStop As Boolean = False                         ' 処理中止ON/OFF
     ''' <summary>
@@ -316,6 +316,8 @@ Public Class frmFileCheck
             Call Me.putFileListExcel()
 
             Me.cmdStop.Visible = False
+            ' A click on 中断 during the export must not stop the next scan.
+            mbolStop = False
 
             Call basCommForm.pEnabledCommandBoutton(Me, True, False, True)
             Call basCommForm.pShowMessageLabel(Me, Me.lblMessage, False, "取得中です...", 3)
