@@ -582,13 +582,13 @@ L0:
         '斜め罫線
         objExl.Selection.Borders(xlDiagonalDown).LineStyle = xlNone
         '                   標準	            一重線	二重線
-        'LineStyle	    xlContinuous	    xlSingle	xlDouble
+        'LineStyle	    xlContinuous	    xlContinuous	xlDouble
         'Weight	                            xlThin	    xlThick
         'ColorIndex	    0	                0	        0
         'TintAndShade	0	                0	        0
         With objExl.Selection.Borders(xlEdgeBottom)
             If (bolSingle = True) Then
-                .LineStyle = xlSingle                                           ' 単線
+                .LineStyle = xlContinuous                                       ' 単線
                 .Weight = xlThin
             Else
                 .LineStyle = xlDouble                                           ' 二重線
