@@ -305,10 +305,10 @@ Module basExcel
     ''' <summary>
     ''' Titles are replaced in case order, and the order matters because the combined titles contain
     ''' the single ones. "[ページ番号] / [総ページ数]" becomes "&amp;P / [総ページ数]" at case 0 and then "&amp;P /
-    ''' &amp;N" at case 1, so case 2 never matches. "[日付] + [時刻]" likewise ends as "&amp;D + &amp;T"
-    ''' before case 5 is reached. Case 6 must stay ahead of case 7, or the "[ファイル名]" inside "[パス] +
-    ''' [ファイル名]" would be replaced first and case 6 would no longer match. Text that matches no
-    ''' title passes through unchanged.
+    ''' &amp;N" at case 1, so case 2 never matches. "[日付] + [時刻]" is case 3, ahead of the single date
+    ''' and time, or it would end as "&amp;D + &amp;T". Case 6 must stay ahead of case 7, or the "[ファイル名]"
+    ''' inside "[パス] + [ファイル名]" would be replaced first and case 6 would no longer match. &amp;Z, the
+    ''' path, ends with its separator. Text that matches no title passes through unchanged.
     ''' </summary>
     Function pGetHeaderFotterExcelTitle2Code(ByVal strIn As String) As String
         Dim i As Integer
@@ -327,17 +327,17 @@ Module basExcel
                     strCurrentTitle = mMSG_ページ番号総ページ数
                     strCode = "&P / &N"
                 Case 3
-                    strCurrentTitle = mMSG_日付
-                    strCode = "&D"
+                    strCurrentTitle = mMSG_日付時刻
+                    strCode = "&D &T"
                 Case 4
                     strCurrentTitle = mMSG_時刻
                     strCode = "&T"
                 Case 5
-                    strCurrentTitle = mMSG_日付時刻
-                    strCode = "&D &T"
+                    strCurrentTitle = mMSG_日付
+                    strCode = "&D"
                 Case 6
                     strCurrentTitle = mMSG_パスファイル名
-                    strCode = "&Z\&F"
+                    strCode = "&Z&F"
                 Case 7
                     strCurrentTitle = mMSG_ファイル名
                     strCode = "&F"
