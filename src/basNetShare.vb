@@ -312,6 +312,8 @@ Module basNetShare
             ' starting at bufptr.
             result = NetShareEnum(ServerName, 2, bufptr, MAX_PREFERRED_LENGTH, entriesread, totalentries, resume_handle)
             If result = ERROR_SUCCESS Then
+                ' bufptr moves through the entries, so the start is kept to free the buffer.
+                Dim bufstart As IntPtr = bufptr
                 'start reading the ShareInfo2 structures located in the buffer
                 Dim i As Integer = 0
                 For i = 0 To entriesread - 1
@@ -347,6 +349,7 @@ Module basNetShare
 
                 Try
                     bufptr = Nothing
+                    Call NetBufferFree(bufstart)
                 Catch ex As Exception
                 End Try
 
@@ -416,6 +419,7 @@ Module basNetShare
 
                 End Try
             Next
+            Call NetBufferFree(bufptr)
         End If
         Return OpenFileList
     End Function
