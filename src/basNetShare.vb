@@ -409,7 +409,7 @@ Module basNetShare
                         ' PathName is the path as the server reports it, but FileInfo and
                         ' IsDirectory are read through this machine's file system.
                         Dim FI As New System.IO.FileInfo(.PathName)
-                        .IsDirectory = (FI.Attributes And System.IO.FileAttributes.Directory) = System.IO.FileAttributes.Directory
+                        .IsDirectory = System.IO.Directory.Exists(.PathName)
                         .FileInfo = FI
                         .FileID = fi3.Id
                         .FileLocks = fi3.FileLocks
