@@ -469,6 +469,7 @@ Module basNetShare
         Else
             PingServer = False
         End If
+        objPing.Dispose()
 
     End Function
 
