@@ -563,7 +563,7 @@ Module basNetShare
             ' dwFlags 0 leaves any remembered connection in the profile, and fForce -1 disconnects
             ' even when files are open.
             res = WNetCancelConnection2(strRemoteName, 0, -1)
-            retVal = eRetCode.ok
+            If res = ERROR_SUCCESS Then retVal = eRetCode.ok
         Catch ex As Exception
 
         End Try
