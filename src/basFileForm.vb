@@ -64,6 +64,7 @@ Module basFileForm
             ' FileName is read only on OK, so a cancelled dialog leaves the "" result.
             retVal = objDialog.FileName
         End If
+        objDialog.Dispose()
 
         Return retVal
 
