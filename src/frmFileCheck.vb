@@ -731,12 +731,14 @@ Public Class frmFileCheck
             Else
                 '' 選択されている場合
                 'フォントカラー更新（文字背景設定とフォント設定で競合しやすいので固定）
+                b_fontcolor.Dispose()
                 b_fontcolor = Brushes.Black
                 'アイテムの背景描画を塗りつぶす(グレー)
                 e.Graphics.FillRectangle(Brushes.LightGray, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
 
             End If
             e.Graphics.DrawString(Me.lstFile.Items(e.Index), e.Font, b_fontcolor, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            If b_fontcolor IsNot Brushes.Black Then b_fontcolor.Dispose()
             ' フォーカスの四角を描画
             e.DrawFocusRectangle()
 
@@ -776,12 +778,14 @@ Public Class frmFileCheck
             Else
                 '' 選択されている場合
                 'フォントカラー更新（文字背景設定とフォント設定で競合しやすいので固定）
+                b_fontcolor.Dispose()
                 b_fontcolor = Brushes.Black
                 'アイテムの背景描画を塗りつぶす(グレー)
                 e.Graphics.FillRectangle(Brushes.LightGray, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
 
             End If
             e.Graphics.DrawString(Me.LstLog.Items(e.Index), e.Font, b_fontcolor, New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))
+            If b_fontcolor IsNot Brushes.Black Then b_fontcolor.Dispose()
             ' フォーカスの四角を描画
             e.DrawFocusRectangle()
 
