@@ -637,10 +637,10 @@ Public Class frmFileCheck
         If strItems.Length > 1 Then
             ' フォルダ抽出
             strFilePathName = basFile.pGetFilePathName2PathNameNet(strItems(1).Trim).ToLower
-            ' The first share path contained in the lowercased folder path wins, and the share's
+            ' The first share path that the lowercased folder path lies in wins, and the share's
             ' original case is used. If none matches, the folder itself is opened.
             For bInt = 0 To mShare.Length - 1
-                If strFilePathName.IndexOf(mShare(bInt).ToLower) > -1 Then
+                If (strFilePathName & "\").IndexOf(mShare(bInt).ToLower & "\") > -1 Then
                     strFilePathName = mShare(bInt)
                     Exit For
                 End If

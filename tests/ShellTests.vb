@@ -13,7 +13,7 @@ Public Class ShellTests
     End Sub
 
     Private Shared Sub Clean()
-        Desk.Remove("/localhost/t8a", "/localhost/t8b", "/localhost/t8c", "/localhost/t9docs", "/localhost/t11docs", "/localhost/_DeleteFiles")
+        Desk.Remove("/localhost/t8a", "/localhost/t8b", "/localhost/t8c", "/localhost/t9docs", "/localhost/t9docs2", "/localhost/t11docs", "/localhost/_DeleteFiles")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -59,15 +59,22 @@ Public Class ShellTests
     <Fact>
     Public Sub Job9_OpensTheShareTheFilesShareAndTheLogFolder()
         Desk.MakeFile("/localhost/t9docs/sub/a.txt")
+        Desk.MakeFile("/localhost/t9docs2/b.txt")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
         Desk.SelectItem(objForm.lstShare, "t9docs")
         objForm.objMenuOpenShare.PerformClick()
         Assert.Equal({"explorer.exe \\localhost\t9docs"}, Reports(1))
 
+        ' A share whose name begins another's is not taken for it.
+        Desk.ListFiles(objForm, "t9docs2")
+        objForm.lstFile.SelectedIndex = 0
+        objForm.objMenuFileOpenShare.PerformClick()
+        Assert.Equal("explorer.exe \\localhost\t9docs2", Reports(2)(1))
+
         Desk.ListFiles(objForm, "t9docs")
         objForm.lstFile.SelectedIndex = 0
         objForm.objMenuFileOpenShare.PerformClick()
-        Assert.Equal("explorer.exe \\localhost\t9docs", Reports(2)(1))
+        Assert.Equal("explorer.exe \\localhost\t9docs", Reports(3)(2))
 
         ' After a server that lists no shares, the file's own folder is opened.
         objForm.txtServer.Text = Environment.MachineName
@@ -75,11 +82,11 @@ Public Class ShellTests
         Desk.SelectItem(objForm.lstServer, Environment.MachineName)
         objForm.cmdGet.PerformClick()
         objForm.objMenuFileOpenShare.PerformClick()
-        Assert.Equal("explorer.exe \\localhost\t9docs\sub", Reports(3)(2))
+        Assert.Equal("explorer.exe \\localhost\t9docs\sub", Reports(4)(3))
 
         objForm.ChkPutLog.Checked = True
         objForm.cmdOpenLog.PerformClick()
-        Assert.Equal("explorer.exe " & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\log", Reports(4)(3))
+        Assert.Equal("explorer.exe " & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\log", Reports(5)(4))
         Assert.True(IO.Directory.Exists(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log")))
     End Sub
 
