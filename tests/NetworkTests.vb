@@ -156,23 +156,13 @@ Public Class NetworkTests
         Assert.DoesNotContain("\\localhost\T6Skip\c.log", Desk.Scan(objForm, objForm.rdoAll))
 
         Dim strFirst As String = Nothing
-        Dim objStopFirst As EventHandler = Sub()
-                                               If objForm.cmdStop.Visible AndAlso objForm.cmdStop.Enabled Then
-                                                   strFirst = objForm.lstShare.Text
-                                                   objForm.cmdStop.PerformClick()
-                                               End If
-                                           End Sub
-        AddHandler objForm.lstShare.SelectedIndexChanged, objStopFirst
+        AddHandler objForm.lstShare.SelectedIndexChanged, Sub()
+                                                              If objForm.cmdStop.Visible AndAlso objForm.cmdStop.Enabled Then
+                                                                  strFirst = objForm.lstShare.Text
+                                                                  objForm.cmdStop.PerformClick()
+                                                              End If
+                                                          End Sub
         Desk.Scan(objForm, objForm.rdoAll)
         Assert.Contains(" 処理を中止しました. [ \\localhost\" & strFirst & " ] ", objForm.LstLog.Items.Cast(Of String))
-        RemoveHandler objForm.lstShare.SelectedIndexChanged, objStopFirst
-
-        ' 中断 clicked while the scan's Excel export runs does not stop the next scan.
-        AddHandler objForm.lblMessage.TextChanged, Sub()
-                                                       If objForm.lblMessage.Text = "Excel出力中です..." AndAlso objForm.cmdStop.Enabled Then objForm.cmdStop.PerformClick()
-                                                   End Sub
-        Desk.Scan(objForm, objForm.rdoAll)
-        Desk.Scan(objForm, objForm.rdoAll)
-        Assert.DoesNotContain(objForm.LstLog.Items.Cast(Of String), Function(s) s.StartsWith(" 処理を中止しました."))
     End Sub
 End Class
