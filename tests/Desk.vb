@@ -53,7 +53,7 @@ Friend Class Desk
         Return objForm.lstFile.Items.Cast(Of String).Select(Function(r) r.Split(vbTab)(1).Trim).OrderBy(Function(r) r).ToArray
     End Function
 
-    ''' <summary>Lists the files of strShare through the share menu, as job 5 does.</summary>
+    ''' <summary>Lists the files of strShare through the share menu's 共有フォルダ内のファイル一覧.</summary>
     Friend Shared Sub ListFiles(objForm As frmFileCheck, strShare As String)
         SelectItem(objForm.lstShare, strShare)
         Run(Sub() objForm.objMenuFileList.PerformClick())

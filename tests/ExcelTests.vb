@@ -1,4 +1,5 @@
-' Job 7, and the end of job 6: the file list written to Excel on the desktop, read back.
+' The file list written to Excel on the desktop, by ファイルへ出力 and at the end of the full
+' scan, read back.
 Imports ClosedXML.Excel
 
 Public Class ExcelTests
@@ -14,7 +15,7 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
-    Public Sub Job7_ExportWritesTheListAndOffersToOpenIt()
+    Public Sub ExportWritesTheListAndOffersToOpenIt()
         Desk.MakeFile("/localhost/t7docs/a.txt", 40, 3 * 1024 * 1024)
         Desk.MakeFile("/localhost/t7docs/b.log")
         Desk.MakeFile("/localhost/t7docs/c.TXT")
@@ -47,7 +48,7 @@ Public Class ExcelTests
     End Sub
 
     <Fact>
-    Public Sub Job6_FullScanWritesItsWorkbookWithoutADialog()
+    Public Sub FullScanWritesItsWorkbookWithoutADialog()
         Desk.MakeFile("/localhost/t7docs/a.txt")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
         Dim strFile As String = IO.Path.Combine(Desk.DeskTop, "ShareFilesAll.xlsx")

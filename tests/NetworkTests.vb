@@ -1,5 +1,5 @@
-' Jobs 3 to 6 against the network stand-in: a server's shares, exclusions, one share's files and
-' the full scan.
+' Against the network stand-in: a server's shares, exclusions, one share's files and the full
+' scan.
 Public Class NetworkTests
     Implements IDisposable
 
@@ -21,7 +21,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job3_ListsSharesLessAdminSharesWithCount()
+    Public Sub ListsSharesLessAdminSharesWithCount()
         IO.Directory.CreateDirectory("/localhost/t3docs")
         IO.Directory.CreateDirectory("/localhost/t3adm$")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
@@ -32,7 +32,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job3_EmptyFieldsAndAServerWithoutShares()
+    Public Sub EmptyFieldsAndAServerWithoutShares()
         Dim objForm As frmFileCheck = Desk.StartOn(Host)
         Assert.Empty(objForm.lstShare.Items)
         Assert.Contains(" ERROR:" & Host & " 取得できませんでした.", objForm.LstLog.Items.Cast(Of String))
@@ -56,7 +56,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job4_ExclusionsAndMoveTarget()
+    Public Sub ExclusionsAndMoveTarget()
         IO.Directory.CreateDirectory("/localhost/t3docs")
         IO.Directory.CreateDirectory("/localhost/_DeleteFiles")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
@@ -76,7 +76,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ShareFilesInRowLayoutOldOnesMarked()
+    Public Sub ShareFilesInRowLayoutOldOnesMarked()
         Desk.MakeFile("/localhost/t5docs/new.txt", 30, 2048)
         Desk.MakeFile("/localhost/t5docs/sub/old.LOG", 31)
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
@@ -96,7 +96,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job5_AShareThatIsGoneLogsItsError()
+    Public Sub AShareThatIsGoneLogsItsError()
         IO.Directory.CreateDirectory("/localhost/t5docs")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
         Desk.SelectItem(objForm.lstShare, "t5docs")
@@ -108,7 +108,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job6_FullScanOverTwoServersInEachMode()
+    Public Sub FullScanOverTwoServersInEachMode()
         Desk.MakeFile("/localhost/t6docs/a.TXT")
         Desk.MakeFile("/localhost/t6docs/b.log")
         Desk.MakeFile("/localhost/T6Skip/c.log")
@@ -144,7 +144,7 @@ Public Class NetworkTests
     End Sub
 
     <Fact>
-    Public Sub Job6_AllListsExclusionsWithPutExclusionAndStopsBetweenShares()
+    Public Sub AllListsExclusionsWithPutExclusionAndStopsBetweenShares()
         Desk.MakeFile("/localhost/T6Skip/c.log")
         Desk.MakeFile("/localhost/t6docs/a.txt")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")

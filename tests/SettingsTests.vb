@@ -1,9 +1,9 @@
-' Jobs 1 and 2: settings kept between runs, the server list; and the rules in the shared modules
-' that they rest on.
+' Settings kept between runs, the server list, and the rules in the shared modules that they
+' rest on.
 Public Class SettingsTests
 
     <Fact>
-    Public Sub Job1_SettingsListsAndPlaceComeBackInANewForm()
+    Public Sub SettingsListsAndPlaceComeBackInANewForm()
         Dim objForm As frmFileCheck = Desk.Start()
         Assert.Matches("^DaldeRex ver:\d+\.\d+\.\d+\.\d+$", objForm.Text)
         objForm.lstServer.Items.Clear()
@@ -43,7 +43,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub Job2_ServersAddOnceAndDelete()
+    Public Sub ServersAddOnceAndDelete()
         Dim objForm As frmFileCheck = Desk.Start()
         Try
             objForm.lstServer.Items.Clear()
@@ -76,7 +76,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub Rules_NumbersPasswordAndUncPaths()
+    Public Sub NumbersPasswordAndUncPaths()
         Assert.Equal(0.0, basComm.pIn2Number(""))
         Assert.Equal(0.0, basComm.pIn2Number("abc"))
         Assert.Equal(1234.5, basComm.pIn2Number("1,234.5"))

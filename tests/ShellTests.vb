@@ -1,5 +1,5 @@
-' Jobs 8 to 11 with the Explorer, command interpreter and net stand-ins on PATH: the share list
-' out, opening folders, clearing network sessions and moving a file.
+' With the Explorer, command interpreter and net stand-ins on PATH: the share list out, opening
+' folders, clearing network sessions and moving a file.
 Public Class ShellTests
     Implements IDisposable
 
@@ -31,7 +31,7 @@ Public Class ShellTests
     End Function
 
     <Fact>
-    Public Sub Job8_ShareListToClipboardAndTextLessExclusions()
+    Public Sub ShareListToClipboardAndTextLessExclusions()
         For Each strShare As String In {"t8a", "t8b", "t8c"}
             IO.Directory.CreateDirectory("/localhost/" & strShare)
         Next
@@ -57,7 +57,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub Job9_OpensTheShareTheFilesShareAndTheLogFolder()
+    Public Sub OpensTheShareTheFilesShareAndTheLogFolder()
         Desk.MakeFile("/localhost/t9docs/sub/a.txt")
         Desk.MakeFile("/localhost/t9docs2/b.txt")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
@@ -91,7 +91,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub Job10_NetUseDeleteIsAskedAndRunOnce()
+    Public Sub NetUseDeleteIsAskedAndRunOnce()
         IO.Directory.CreateDirectory("/localhost/t9docs")
         Dim objForm As frmFileCheck = Desk.StartOn("localhost")
         objForm.ChkNetUseDelete.Checked = True
@@ -118,7 +118,7 @@ Public Class ShellTests
     End Function
 
     <Fact>
-    Public Sub Job11_MovesTheSelectedFileUnderTheMoveTargetShare()
+    Public Sub MovesTheSelectedFileUnderTheMoveTargetShare()
         IO.Directory.CreateDirectory("/localhost/_DeleteFiles")
         Dim objForm As frmFileCheck = SelectFileToMove()
 
@@ -132,7 +132,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub Job11_AMoveTargetThatCannotBeReachedSaysSoAndKeepsTheFile()
+    Public Sub AMoveTargetThatCannotBeReachedSaysSoAndKeepsTheFile()
         Dim objForm As frmFileCheck = SelectFileToMove()
 
         Desk.Run(Sub() objForm.objMenuFileMove.PerformClick())
