@@ -243,7 +243,7 @@ Module basNetShare
             If Not Closed Then
                 Dim result As Integer
                 result = NetFileClose(ServerName, FileID)
-                If result <> 0 Then
+                If result <> ERROR_SUCCESS Then
                     System.Console.WriteLine("File Close error : " & result)
                 Else
                     Closed = True
@@ -395,12 +395,12 @@ Module basNetShare
                     offset = CType(offset.ToInt64() + Marshal.SizeOf(fi3), IntPtr)
                     With NFI
                         'Permissions
-                        If fi3.Permissions And &H1 Then .Permissions &= "+Read"
-                        If fi3.Permissions And &H2 Then .Permissions &= "+Write"
-                        If fi3.Permissions And &H4 Then .Permissions &= "+Create"
-                        If fi3.Permissions And &H8 Then .Permissions &= "+Execute"
-                        If fi3.Permissions And &H10 Then .Permissions &= "+Delete"
-                        If fi3.Permissions And &H20 Then .Permissions &= "+Security"
+                        If fi3.Permissions And PERM_FILE_READ Then .Permissions &= "+Read"
+                        If fi3.Permissions And PERM_FILE_WRITE Then .Permissions &= "+Write"
+                        If fi3.Permissions And PERM_FILE_CREATE Then .Permissions &= "+Create"
+                        If fi3.Permissions And ACCESS_EXEC Then .Permissions &= "+Execute"
+                        If fi3.Permissions And ACCESS_DELETE Then .Permissions &= "+Delete"
+                        If fi3.Permissions And ACCESS_ATRIB Then .Permissions &= "+Security"
                         If .Permissions.Length > 1 Then .Permissions = .Permissions.Remove(0, 1)
                         'Other Info
                         .ServerName = ServerName
@@ -408,9 +408,8 @@ Module basNetShare
                         .PathName = fi3.PathName
                         ' PathName is the path as the server reports it, but FileInfo and
                         ' IsDirectory are read through this machine's file system.
-                        Dim FI As New System.IO.FileInfo(.PathName)
+                        .FileInfo = New System.IO.FileInfo(.PathName)
                         .IsDirectory = System.IO.Directory.Exists(.PathName)
-                        .FileInfo = FI
                         .FileID = fi3.Id
                         .FileLocks = fi3.FileLocks
                     End With
@@ -534,7 +533,7 @@ Module basNetShare
             Loop
 
             'resをチェックする
-            If res = 0 Then
+            If res = ERROR_SUCCESS Then
                 'エラーでない
                 retVal = eRetCode.ok
             End If
