@@ -619,7 +619,6 @@ Public Class frmFileCheck
             e As System.EventArgs) Handles objMenuFileOpenShare.Click
 
         Dim strFilePathName As String = ""
-        Dim strShare As String = ""
         Dim strItems() As String = Nothing
         Dim bInt As Integer = 0
 
@@ -685,8 +684,7 @@ Public Class frmFileCheck
 
         Me.lblMessageStatus.Visible = True
 
-        Dim strTemp As String = Me.lstFile.Text
-        Dim strItems() As String = strTemp.Split(vbTab)
+        Dim strItems() As String = Me.lstFile.Text.Split(vbTab)
         Dim strFileName As String = ""
 
         If strItems.Length = 0 Then
@@ -1151,7 +1149,6 @@ Public Class frmFileCheck
 
         Dim objRet As New ArrayList
         Dim intCount As Integer = 0
-        Dim intN As Integer = -1
         Dim strMsg As String = ""
 
         ' mShare and lstShare are reset before the lookup. After a failed lookup, both are empty.
@@ -1294,7 +1291,6 @@ Public Class frmFileCheck
         Dim strExcludeExtend As String = Me.txtExtend.Text.ToLower
 
         Dim infFiles() As basFile.pinfFile = Nothing
-        Dim DateToday As Date = Now
         Dim bolAdd As Boolean = False
         Dim bolPutLog As Boolean = Me.ChkPutLog.Checked
         Dim strFolderLog As String = Me.GetFolderLog
@@ -1533,7 +1529,6 @@ Public Class frmFileCheck
     ''' <remarks></remarks>
     Private Sub SetShareFileList(strServer As String, strShare As String)
         Dim strShareFull As String = "\\" & strServer & "\" & strShare
-        Dim strMsg As String = ""
         Dim strUserName As String = Me.txtUser.Text
         Dim strPassward As String = Me.txtPassword.Text
         Dim strMessage As String = ""
@@ -1662,7 +1657,6 @@ Public Class frmFileCheck
         Dim strData As String = ""
         Dim intMatchCount As Integer = 0
         Dim dateLastWrite As Date = CDate("1990/01/01")
-        Dim DateToday As Date = Now
         Dim strPut As String = ""
         Dim dblNumData As Double = 0
         Dim ip_DayNum As Integer = basComm.pIn2Number(txtDayNum.Text)
@@ -1716,7 +1710,7 @@ Public Class frmFileCheck
                     ' Only the date parts are compared, in whole days. With 30 days set, a file
                     ' last written 31 days before today is marked and one written exactly 30 days
                     ' before is not, whatever the times of day.
-                    dblNumData = DateDiff(DateInterval.Day, CDate(dateLastWrite.ToString("yyyy/MM/dd")), CDate(Now.ToString("yyyy/MM/dd")))
+                    dblNumData = DateDiff(DateInterval.Day, dateLastWrite.Date, Now.Date)
 
                     If dblNumData > ip_DayNum Then
                         ' Both prefixes are two characters long, so the dates line up whether a
