@@ -620,7 +620,7 @@ Public Class frmFileCheck
 
         Dim strFilePathName As String = ""
         Dim strItems() As String = Nothing
-        Dim bInt As Integer = 0
+        Dim intCount As Integer = 0
 
         If Me.lstFile.Items.Count = 0 Then
             Exit Sub
@@ -629,7 +629,7 @@ Public Class frmFileCheck
             Exit Sub
         End If
 
-        bInt = 0
+        intCount = 0
         ' Column 1 of a row is the padded full path, and Trim removes the padding before the
         ' folder is taken.
         strItems = Me.lstFile.Text.Split(vbTab)
@@ -638,9 +638,9 @@ Public Class frmFileCheck
             strFilePathName = basFile.pGetFilePathName2PathNameNet(strItems(1).Trim).ToLower
             ' The first share path that the lowercased folder path lies in wins, and the share's
             ' original case is used. If none matches, the folder itself is opened.
-            For bInt = 0 To mShare.Length - 1
-                If (strFilePathName & "\").IndexOf(mShare(bInt).ToLower & "\") > -1 Then
-                    strFilePathName = mShare(bInt)
+            For intCount = 0 To mShare.Length - 1
+                If (strFilePathName & "\").IndexOf(mShare(intCount).ToLower & "\") > -1 Then
+                    strFilePathName = mShare(intCount)
                     Exit For
                 End If
             Next
@@ -751,7 +751,7 @@ Public Class frmFileCheck
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub LstLoge_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles LstLog.DrawItem
+    Private Sub LstLog_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles LstLog.DrawItem
         '選択されていない場合は何もしない
         If e.Index = -1 Then
             Return
@@ -880,9 +880,9 @@ Public Class frmFileCheck
     ''' <summary>
     ''' 設定情報を操作する
     ''' </summary>
-    ''' <param name="bolGet">TRUE=取得 / FALSE=保存</param>
+    ''' <param name="eMode">eGet=取得 / eSave=保存</param>
     ''' <remarks></remarks>
-    Private Sub GetSaveFormSetting(bolGet As basComm.eGetSave)
+    Private Sub GetSaveFormSetting(eMode As basComm.eGetSave)
         Dim strFolder As String = basFile.pGetPath2GalratecAppSettingExeRoute
         Dim strFile As String
         Dim strLineData As String
@@ -897,7 +897,7 @@ Public Class frmFileCheck
         ' the same encoding.
         strFile = basFile.pAdd_PathFile(strFolder, basFile.pGetApp2RouteExecuteName & "_" & Me.Name & ".ini")
 
-        If bolGet = basComm.eGetSave.eGet Then
+        If eMode = basComm.eGetSave.eGet Then
             ' The defaults are set first and remain whenever the file is missing or lacks a key.
             ' The three radio buttons share one container, so checking rdoAll clears rdoUnMatch,
             ' and the effective default is 全件.
@@ -1012,9 +1012,9 @@ Public Class frmFileCheck
     ''' <summary>
     ''' 調査対象サーバー・一覧を操作する
     ''' </summary>
-    ''' <param name="bolGet">TRUE=取得 / FALSE=保存</param>
+    ''' <param name="eMode">eGet=取得 / eSave=保存</param>
     ''' <remarks></remarks>
-    Private Sub GetSaveServerList(bolGet As basComm.eGetSave)
+    Private Sub GetSaveServerList(eMode As basComm.eGetSave)
         Dim strFolder As String = basFile.pGetPath2GalratecAppSettingExeRoute
         Dim strFile As String
         Dim strLineData As String
@@ -1023,7 +1023,7 @@ Public Class frmFileCheck
 
         strFile = basFile.pAdd_PathFile(strFolder, Me.Name & "_folder.lst")
 
-        If bolGet = basComm.eGetSave.eGet Then
+        If eMode = basComm.eGetSave.eGet Then
             Me.lstServer.Items.Clear()
             ' Sorting is off while loading and turned on afterwards, so the list sorts once.
             ' Saving writes the items in that sorted order.
@@ -1076,9 +1076,9 @@ Public Class frmFileCheck
     ''' <summary>
     ''' 除外共有フォルダ一覧操作(ファイルアクセス)
     ''' </summary>
-    ''' <param name="bolGet"></param>
+    ''' <param name="eMode"></param>
     ''' <remarks></remarks>
-    Private Sub GetSaveShareExclusionList(bolGet As basComm.eGetSave)
+    Private Sub GetSaveShareExclusionList(eMode As basComm.eGetSave)
         Dim strFolder As String = basFile.pGetPath2GalratecAppSettingExeRoute
         Dim strFile As String
         Dim strLineData As String
@@ -1087,7 +1087,7 @@ Public Class frmFileCheck
 
         strFile = basFile.pAdd_PathFile(strFolder, Me.Name & "_ShareExclusion.lst")
 
-        If bolGet = basComm.eGetSave.eGet Then
+        If eMode = basComm.eGetSave.eGet Then
             Me.lstShaerExclusion.Items.Clear()
             Me.lstShaerExclusion.Sorted = False
 
@@ -1245,9 +1245,9 @@ Public Class frmFileCheck
     ''' <param name="strShareExclusion"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function ChkShareExculasion(strShare As String, strShareExclusion() As String) As basComm.eRetCode
+    Private Function ChkShareExclusion(strShare As String, strShareExclusion() As String) As basComm.eRetCode
 
-        ChkShareExculasion = basComm.eRetCode.failed
+        ChkShareExclusion = basComm.eRetCode.failed
 
         Dim intCount As Integer = 0
 
@@ -1257,7 +1257,7 @@ Public Class frmFileCheck
                 ' sides. It returns ok on the first hit and failed otherwise. It also returns
                 ' failed when the list is Nothing, because that exception is swallowed.
                 If strShare = strShareExclusion(intCount) Then
-                    ChkShareExculasion = basComm.eRetCode.ok
+                    ChkShareExclusion = basComm.eRetCode.ok
                     Exit For
                 End If
             Next
@@ -1299,7 +1299,7 @@ Public Class frmFileCheck
         Dim strAllListSuffix As String = ""
         Dim intStartServerCount As Integer = 0
         Dim intEndServerCount As Integer = lstServer.Items.Count - 1
-        Dim mMsgResult As MsgBoxResult = MsgBoxResult.No
+        Dim bResult As MsgBoxResult = MsgBoxResult.No
 
         Try
             ' The prompt appears only while mintNetUseDeleteCount is 0. The count rises only after
@@ -1309,8 +1309,8 @@ Public Class frmFileCheck
             If Me.ChkNetUseDelete.Checked = True And Me.mintNetUseDeleteCount = 0 Then
                 strMsg = "net use * /delete で"
                 strMsg &= vbNewLine & "全セッションを接続情報を削除します."
-                mMsgResult = MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                If mMsgResult = MsgBoxResult.Yes Then
+                bResult = MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                If bResult = MsgBoxResult.Yes Then
                     ' net use * /delete
                     Call Me.StartNetUseDelete()
                 End If
@@ -1424,7 +1424,7 @@ Public Class frmFileCheck
                                 bolAdd = True
                             Else
                                 '除外指定あり
-                                If Me.ChkShareExculasion(strShareName.ToLower & strAllListSuffix, strShareExclusion) = basComm.eRetCode.ok Then
+                                If Me.ChkShareExclusion(strShareName.ToLower & strAllListSuffix, strShareExclusion) = basComm.eRetCode.ok Then
                                     bolAdd = False
                                     strMsg = " ◆除外フォルダ:" & strShare
                                     Call basCommForm.pAddListBoxItem(strMsg, Me.LstLog, False, False, True, False, False, False, True)
@@ -1615,12 +1615,12 @@ Public Class frmFileCheck
             ' only deleted below, so the next call writes and runs a fresh one.
             If pRetVal = basComm.eRetCode.ok Then
             Else
-                Dim n As New System.IO.StreamWriter(strFileName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
-                n.WriteLine("net use * /delete")
+                Dim sw As New System.IO.StreamWriter(strFileName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
+                sw.WriteLine("net use * /delete")
                 ' "exit" ends the command session once net use has finished.
-                n.WriteLine("exit")
-                n.Close()
-                n.Dispose()
+                sw.WriteLine("exit")
+                sw.Close()
+                sw.Dispose()
 
                 ' 処理実行
                 Call basComm.pProcessWait(strFileName, "", -1, Nothing, 0)
@@ -1659,16 +1659,16 @@ Public Class frmFileCheck
         Dim dateLastWrite As Date = CDate("1990/01/01")
         Dim strPut As String = ""
         Dim dblNumData As Double = 0
-        Dim ip_DayNum As Integer = basComm.pIn2Number(txtDayNum.Text)
+        Dim intDayNum As Integer = basComm.pIn2Number(txtDayNum.Text)
 
         ' An exception, for instance when infFiles is Nothing, is swallowed and only ends adding
         ' files from this share.
         Try
             ' A day count of zero is replaced by 30, both in the box and for this run. The box
             ' accepts at most two characters.
-            If ip_DayNum = 0 Then
+            If intDayNum = 0 Then
                 txtDayNum.Text = "30"
-                ip_DayNum = 30
+                intDayNum = 30
             End If
             For lngCount = 0 To infFiles.Count - 1
                 bolMatchExecute = False
@@ -1712,7 +1712,7 @@ Public Class frmFileCheck
                     ' before is not, whatever the times of day.
                     dblNumData = DateDiff(DateInterval.Day, dateLastWrite.Date, Now.Date)
 
-                    If dblNumData > ip_DayNum Then
+                    If dblNumData > intDayNum Then
                         ' Both prefixes are two characters long, so the dates line up whether a
                         ' row is marked or not. Windows file names cannot contain "*", so the mark
                         ' that the drawing code and the export look for can only come from here.
@@ -2144,7 +2144,7 @@ Public Class frmFileCheck
         Dim strSeparate As String = ""
         Dim strAddChar As String = Me.txtAddChar.Text.Trim
         Dim bolError As Boolean = False
-        Dim bolSpride As Boolean = False
+        Dim bolExclusion As Boolean = False
         Dim intPushCount As Integer = 0
 
         Try
@@ -2175,20 +2175,20 @@ Public Class frmFileCheck
             End If
 
             For intCount = 0 To Me.lstShare.Items.Count - 1
-                bolSpride = False
+                bolExclusion = False
                 If Me.lstShaerExclusion.Items.Count = 0 Then
-                    bolSpride = False
+                    bolExclusion = False
                 Else
                     For intCount2 = 0 To Me.lstShaerExclusion.Items.Count - 1
                         ' Exclusions match ignoring case, and unlike the scan, no "_all" suffix is
                         ' applied here.
                         If Me.lstShare.Items.Item(intCount).ToString.ToLower = Me.lstShaerExclusion.Items.Item(intCount2).ToString.ToLower Then
-                            bolSpride = True
+                            bolExclusion = True
                             Exit For
                         End If
                     Next
                 End If
-                If bolSpride = False Then
+                If bolExclusion = False Then
                     If intPushCount = 0 Then
                         ' Each kept line is the separator, then the share name, then the added
                         ' text. With ChkKanma on and txtAddChar "$", share "docs" becomes
@@ -2207,9 +2207,9 @@ Public Class frmFileCheck
                 Clipboard.SetText(strList)
                 strMsg = "Clipbordへ出力しました."
             Else
-                Dim n As New System.IO.StreamWriter(strFilePathName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
-                n.Write(strList)
-                n.Close()
+                Dim sw As New System.IO.StreamWriter(strFilePathName, False, System.Text.Encoding.GetEncoding("Shift-JIS"))
+                sw.Write(strList)
+                sw.Close()
                 strMsg = "テキストファイルへ出力しました."
             End If
             Call MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Information)
