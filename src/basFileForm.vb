@@ -80,25 +80,24 @@ Module basFileForm
         '戻り値定義
         Dim retVal As String = ""
 
-        Dim objFoleder As New FolderBrowserDialog()
+        Dim objFolder As New FolderBrowserDialog()
 
         '説明
-        objFoleder.Description = strTitle
+        objFolder.Description = strTitle
 
         'デフォルトフォルダの設定
-        If strDefPath = "" Then strDefPath = ""
-        objFoleder.SelectedPath = strDefPath
+        objFolder.SelectedPath = strDefPath
 
         'ユーザーが新しいフォルダを作成できる
-        objFoleder.ShowNewFolderButton = bolNewFolder
+        objFolder.ShowNewFolderButton = bolNewFolder
 
         'ダイアログを表示
-        If objFoleder.ShowDialog() = DialogResult.OK Then
-            retVal = objFoleder.SelectedPath
+        If objFolder.ShowDialog() = DialogResult.OK Then
+            retVal = objFolder.SelectedPath
         End If
 
         'ダイアログを閉じる
-        objFoleder.Dispose()
+        objFolder.Dispose()
 
         Return retVal
     End Function

@@ -286,7 +286,7 @@ Module basNetShare
         Dim totalentries As Integer = 0
         Dim ShareList As New ArrayList
         Dim NSI As NetShareInfo
-        Dim retVal As String = ""
+        Dim strMsg As String = ""
 
         If ServerName = "" Then ServerName = Environment.MachineName
 
@@ -356,10 +356,10 @@ Module basNetShare
             End If
         Catch ex As Exception
 
-            retVal = "GetShareInfo.でエラーがありました."
-            retVal &= vbCrLf & " " & ex.Message
-            retVal &= vbCrLf & "のエラーがありました."
-            MessageBox.Show(objF, retVal, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            strMsg = "GetShareInfo.でエラーがありました."
+            strMsg &= vbCrLf & " " & ex.Message
+            strMsg &= vbCrLf & "のエラーがありました."
+            MessageBox.Show(objF, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Try
 

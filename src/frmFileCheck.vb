@@ -1530,7 +1530,7 @@ Public Class frmFileCheck
     Private Sub SetShareFileList(strServer As String, strShare As String)
         Dim strShareFull As String = "\\" & strServer & "\" & strShare
         Dim strUserName As String = Me.txtUser.Text
-        Dim strPassward As String = Me.txtPassword.Text
+        Dim strPassword As String = Me.txtPassword.Text
         Dim strMessage As String = ""
         Dim infFiles() As basFile.pinfFile = Nothing
         Dim dblNumData As Double = 0
@@ -1560,7 +1560,7 @@ Public Class frmFileCheck
         End If
 
         ' サーバー接続
-        pRetVal = basNetShare.pConnectServer(strUserName, strPassward, strShareFull, strMessage)
+        pRetVal = basNetShare.pConnectServer(strUserName, strPassword, strShareFull, strMessage)
         ' On a connection failure the file list stays empty, because it was cleared above.
         If pRetVal = basComm.eRetCode.failed Then
             strMessage = " ERROR:接続失敗:" & strShareFull
@@ -1768,13 +1768,13 @@ Public Class frmFileCheck
         OpenShareFolder = basComm.eRetCode.failed
 
         Dim strUserName As String = Me.txtUser.Text
-        Dim strPassward As String = Me.txtPassword.Text
+        Dim strPassword As String = Me.txtPassword.Text
         Dim strMsg As String = ""
 
         Try
             ' Connecting with the form's credentials comes first so that Explorer can open the
             ' share path. On failure, the dialog shows strMsg.
-            pRetVal = basNetShare.pConnectServer(strUserName, strPassward, strShare, strMsg)
+            pRetVal = basNetShare.pConnectServer(strUserName, strPassword, strShare, strMsg)
             If pRetVal = basComm.eRetCode.failed Then
                 Call MessageBox.Show(Me, strMsg, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
